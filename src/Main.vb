@@ -37,15 +37,18 @@ ErrorHandler:
 
     Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Only files directly in the folder are removed; subfolders stay, and GetFiles throws if
-        ' the folder does not exist.
-        For Each file As String In System.IO.Directory.GetFiles("C:\temp\Tellavel\")
-            System.IO.File.Delete(file)
-        Next
+        ' Only files directly in the folder are removed; subfolders stay, and before the first
+        ' capture makes the folder there is nothing to remove.
+        If System.IO.Directory.Exists("C:\temp\Tellavel\") Then
+            For Each file As String In System.IO.Directory.GetFiles("C:\temp\Tellavel\")
+                System.IO.File.Delete(file)
+            Next
+        End If
 
     End Sub
 
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        get_Startup_path()
         load_default_if_needed()
         Load_config()
         show_parameters_on_screen()

@@ -58,8 +58,8 @@ Public Class preview
         If PrintDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
             PrintDocument1.PrinterSettings = PrintDialog1.PrinterSettings
             PrintDocument1.DocumentName = "Tellavel"
-            PrintDocument1.Print()
             Label1.Text = "printing to paper..."
+            PrintDocument1.Print()
         End If
 
     End Sub

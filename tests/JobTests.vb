@@ -11,12 +11,13 @@ Public Class JobTests
     <Fact>
     Public Sub Start_FromAnotherWorkingFolder_WritesAndReadsConfigIni_RegistersTheHotkey_AndShowsTheTrayIcon()
         Global.Tellavel.My.Forms.Main = Nothing
+        Startup_path = Nothing
         Environment.CurrentDirectory = Path.GetTempPath()
-        File.Delete(Application.StartupPath & "\config.ini")
+        File.Delete(Path.Combine(Application.StartupPath, "config.ini"))
 
         Dim main As Global.Tellavel.Main = Started()
 
-        Assert.Equal("Dir_Path = C:\temp\Tellavel\", File.ReadAllLines(Application.StartupPath & "\config.ini")(0))
+        Assert.Equal("Dir_Path = C:\temp\Tellavel\", File.ReadAllLines(Path.Combine(Application.StartupPath, "config.ini"))(0))
         Assert.Equal({"C:\temp\Tellavel\", "tellavel_", "png"}, {Dir_Path, Prefix_fn, Subfix_fn})
         Assert.Equal({2, Keys.G, 3}, {hotfsModifiers_reg, hotVkey_reg, Area})
         Assert.True(main.Tellavel.Visible)

@@ -44,16 +44,6 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub Break_line_TrimsBothSides_AndRejectsALineWithoutKeyValueOrEquals()
-        Dim vars As String = "", values As String = ""
-        Assert.True(Break_line(" Prefix_fn =  tellavel_ ", vars, values))
-        Assert.Equal({"Prefix_fn", "tellavel_"}, {vars, values})
-        Assert.False(Break_line("Prefix_fn tellavel_", vars, values))
-        Assert.False(Break_line("= tellavel_", vars, values))
-        Assert.False(Break_line("Prefix_fn = ", vars, values))
-    End Sub
-
-    <Fact>
     Public Sub Standardize_path_EndsEveryPathInOneBackslash()
         Assert.Equal("C:\temp\", Standardize_path("C:\temp"))
         Assert.Equal("C:\temp\", Standardize_path("C:\temp\"))

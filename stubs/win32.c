@@ -187,24 +187,25 @@ int RegisterHotKey(Window window, int id, int modifiers, int key)
     else
         return 0;
     if (!hotkey_display) {
-        display();
+        display(); /* at the program's start: from now on the server keeps copies of windows */
         if (!(hotkey_display = XOpenDisplay(NULL)))
             return 0;
         pthread_create(&thread, NULL, hotkey_loop, NULL);
     }
+    KeyCode code = XKeysymToKeycode(hotkey_display, symbol);
+    unsigned mask = (modifiers & MOD_ALT ? Mod1Mask : 0) | (modifiers & MOD_CONTROL ? ControlMask : 0)
+                  | (modifiers & MOD_SHIFT ? ShiftMask : 0) | (modifiers & MOD_WIN ? Mod4Mask : 0);
     pthread_mutex_lock(&hotkey_lock);
-    if (hotkey_count == 64) {
+    /* As on Windows, keys that a hotkey already has cannot be registered again. */
+    int taken = hotkey_count == 64;
+    for (int i = 0; i < hotkey_count; i++)
+        taken |= hotkeys[i].code == code && hotkeys[i].mask == mask;
+    if (taken) {
         pthread_mutex_unlock(&hotkey_lock);
         return 0;
     }
     Hotkey *h = &hotkeys[hotkey_count++];
-    h->window = window;
-    h->id = id;
-    h->modifiers = modifiers;
-    h->key = key;
-    h->code = XKeysymToKeycode(hotkey_display, symbol);
-    h->mask = (modifiers & MOD_ALT ? Mod1Mask : 0) | (modifiers & MOD_CONTROL ? ControlMask : 0)
-            | (modifiers & MOD_SHIFT ? ShiftMask : 0) | (modifiers & MOD_WIN ? Mod4Mask : 0);
+    *h = (Hotkey){ window, id, modifiers, key, code, mask };
     pthread_mutex_unlock(&hotkey_lock);
     grab(h, 1);
     return 1;

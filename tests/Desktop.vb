@@ -3,7 +3,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Drives the program on the stand-in desktop that run.sh brings up, the way a user does, and
-''' closes the windows that a test leaves open, except the main window.
+''' closes the windows that a test leaves open: the main window's tray icon goes with it, before
+''' Mono's shutdown could dispose it after the X connection has closed.
 ''' </summary>
 Public MustInherit Class Desktop
     Implements IDisposable
@@ -44,7 +45,7 @@ Public MustInherit Class Desktop
         Xdotool("mouseup 1")
     End Sub
 
-    ''' <summary>The main window as the program starts it, its Load run once.</summary>
+    ''' <summary>The main window as the program starts it.</summary>
     Protected Shared Function Started() As Global.Tellavel.Main
         Dim main As Global.Tellavel.Main = Global.Tellavel.My.Forms.Main
         If Not main.Visible Then
@@ -79,7 +80,7 @@ Public MustInherit Class Desktop
 
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If Not TypeOf open Is Global.Tellavel.Main Then open.Close()
+            open.Close()
         Next
         Pump(200)
     End Sub

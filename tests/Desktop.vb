@@ -3,8 +3,7 @@ Imports System.Threading
 
 ''' <summary>
 ''' Drives the program on the stand-in desktop that run.sh brings up, the way a user does, and
-''' closes the windows that a test leaves open: the main window's tray icon goes with it, before
-''' Mono's shutdown could dispose it after the X connection has closed.
+''' closes the windows that a test leaves open.
 ''' </summary>
 Public MustInherit Class Desktop
     Implements IDisposable
@@ -49,6 +48,7 @@ Public MustInherit Class Desktop
     Protected Shared Function Started() As Global.Tellavel.Main
         Dim main As Global.Tellavel.Main = Global.Tellavel.My.Forms.Main
         If Not main.Visible Then
+            trayIcons.Add(main.Tellavel)
             main.Show()
             Pump(500)
         End If
@@ -78,7 +78,15 @@ Public MustInherit Class Desktop
         Return red
     End Function
 
+    ''' <summary>
+    ''' Mono leaves a NotifyIcon out of its form's components, so closing the main window does not
+    ''' dispose its tray icon; its finalizer would run after the X connection has closed.
+    ''' </summary>
+    Private Shared ReadOnly trayIcons As New List(Of NotifyIcon)
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        trayIcons.ForEach(Sub(icon) icon.Dispose())
+        trayIcons.Clear()
         For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
             open.Close()
         Next

@@ -33,7 +33,8 @@ Public Class JobTests
 
         Xdotool("key ctrl+g")
         Assert.True(WaitFor(Function() Global.Tellavel.My.Forms.inVisibleCapWin.Visible))
-        Drag(New Point(250, 200), New Point(150, 130))
+        Dim corner As Point = red.PointToScreen(Point.Empty)
+        Drag(corner + New Size(150, 100), corner + New Size(50, 30))
 
         Dim preview As preview = Global.Tellavel.My.Forms.preview
         Assert.True(WaitFor(Function() preview.Visible))
@@ -169,6 +170,7 @@ Public Class JobTests
     Public Sub ActiveWindowAndFullScreen_CaptureRealPixels_AndTheHotkeySavesTheNextPngWithoutPreview()
         Dim main As Global.Tellavel.Main = Started()
         Dim red As Form = RedWindow()
+        Dim corner As Point = red.PointToScreen(Point.Empty)
         Dim capture As New ScreenCapture()
         Dim folder As String = NewCaptureFolder()
 
@@ -178,10 +180,8 @@ Public Class JobTests
         End Using
         Using fullScreen As Bitmap = CType(capture.CaptureScreen(2), Bitmap)
             Assert.Equal(Screen.PrimaryScreen.Bounds.Size, fullScreen.Size)
-            Assert.Equal(Color.Red.ToArgb(), fullScreen.GetPixel(red.Left + 1, red.Top + 1).ToArgb())
+            Assert.Equal(Color.Red.ToArgb(), fullScreen.GetPixel(corner.X, corner.Y).ToArgb())
         End Using
-        red.Activate()
-        WaitFor(Function() red.Focused OrElse red.ContainsFocus)
         Area = 1
         capture.CaptureScreenToFile(folder & "active.png", Imaging.ImageFormat.Png)
         capture.CaptureWindowToFile(red.Handle, folder & "window.png", Imaging.ImageFormat.Png)

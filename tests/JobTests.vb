@@ -10,7 +10,6 @@ Public Class JobTests
 
     <Fact>
     Public Sub Start_FromAnotherWorkingFolder_WritesAndReadsConfigIni_RegistersTheHotkey_AndShowsTheTrayIcon()
-        Global.Tellavel.My.Forms.Main = Nothing
         Startup_path = Nothing
         Environment.CurrentDirectory = Path.GetTempPath()
         File.Delete(Path.Combine(Application.StartupPath, "config.ini"))

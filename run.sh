@@ -7,9 +7,11 @@
 set -e
 cd "$(dirname "$0")"
 export DISPLAY=:99 MONO_IOMAP=all
-if [ ! -S /tmp/.X11-unix/X99 ]; then
+# A screen that does not answer left its lock and socket behind: clear them first.
+if ! xdotool getdisplaygeometry >/dev/null 2>&1; then
+    rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
     Xvfb :99 -screen 0 1024x768x24 >/dev/null 2>&1 &
-    until [ -S /tmp/.X11-unix/X99 ]; do sleep 0.2; done
+    until xdotool getdisplaygeometry >/dev/null 2>&1; do sleep 0.2; done
 fi
 pgrep -x icewm >/dev/null || { icewm >/dev/null 2>&1 & sleep 2; }
 pgrep -x cupsd >/dev/null || /usr/sbin/cupsd

@@ -1,7 +1,7 @@
 Module IO
     ''' <summary>
-    ''' Always overwrites every setting with the defaults and writes them out; Startup_path must
-    ''' already be set.
+    ''' Sets every setting to its default, and writes them out only where config.ini does not exist
+    ''' yet, so that get_Config then reads the saved settings; Startup_path must already be set.
     ''' </summary>
     Public Sub load_default_if_needed()
         Dir_Path = "C:\temp\Tellavel\"
@@ -11,7 +11,9 @@ Module IO
         hotVkey = Keys.G
         Area = 3
 
-        set_Config(Startup_path & "config.ini")
+        If Not System.IO.File.Exists(Startup_path & "config.ini") Then
+            set_Config(Startup_path & "config.ini")
+        End If
     End Sub
 
     Public Sub get_Startup_path()

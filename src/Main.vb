@@ -10,19 +10,19 @@ Public Class Main
         Application.DoEvents()
         Dim iData As IDataObject
         iData = Clipboard.GetDataObject()
-        ' Without a bitmap on the clipboard no file is written, yet the function still reaches
-        ' SaveScreen = True.
+        ' Without a bitmap on the clipboard no file is written, and the function returns False.
         If iData.GetDataPresent(GetType(System.Drawing.Bitmap)) Then
             Dim bitMap As Bitmap
             bitMap = CType(iData.GetData(GetType(System.Drawing.Bitmap)), System.Drawing.Bitmap)
 
             bitMap.Save(theFile, System.Drawing.Imaging.ImageFormat.Png)
+            bitMap.Dispose()
+            SaveScreen = True
         End If
         preview.PictureBox1.Image = Clipboard.GetImage()
         ' Replacing the clipboard contents means a later call does not find this capture still
         ' present.
         Clipboard.SetDataObject(0)
-        SaveScreen = True
 
         Exit Function
 
@@ -117,7 +117,7 @@ ErrorHandler:
 
         If FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-            Dim Dir_Path As String = Standardize_path(FolderBrowserDialog1.SelectedPath)
+            Dir_Path = Standardize_path(FolderBrowserDialog1.SelectedPath)
 
         End If
 

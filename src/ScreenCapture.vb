@@ -170,6 +170,7 @@ Public Class ScreenCapture
     Public Sub CaptureWindowToFile(ByVal handle As IntPtr, ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat)
         Dim img As Image = CaptureWindow(handle)
         img.Save(filename, format)
+        img.Dispose()
     End Sub
 
     Public Sub CaptureScreenToFile(ByVal filename As String, ByVal format As System.Drawing.Imaging.ImageFormat)

@@ -59,6 +59,7 @@ Public Class inVisibleCapWin
     Private Sub inVisibleCapWin_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim myPen As New Pen(Color.Black, 1.5)
         e.Graphics.DrawRectangle(myPen, Me.drawRect)
+        myPen.Dispose()
         e.Graphics.DrawRectangle(Pens.Black, Me.drawRect)
     End Sub
     

@@ -32,12 +32,12 @@ Public Class preview
             ' The offset is half the visible area, not half the image: a client width of 490 gives
             ' 245.
             Panel2.HorizontalScroll.Value = CInt(Panel2.ClientSize.Width * 0.5)
-            Panel2.VerticalScroll.Value = CInt(Panel2.ClientSize.Height * 0.5)
+            Panel2.VerticalScroll.Value = Math.Min(CInt(Panel2.ClientSize.Height * 0.5), Panel2.VerticalScroll.Maximum)
         ElseIf PictureBox1.Width < Panel2.Width Then
             ' A 300-pixel image in a 500-pixel client area gets Left 100. An image narrower but
-            ' taller than the panel gets a negative Top.
+            ' taller than the panel gets Top 0, where auto-scroll reaches its top.
             PictureBox1.Left = CInt((Panel2.ClientSize.Width - PictureBox1.Width) / 2)
-            PictureBox1.Top = CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2)
+            PictureBox1.Top = Math.Max(0, CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2))
             Panel2.ScrollControlIntoView(PictureBox1)
         End If
     End Sub

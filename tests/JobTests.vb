@@ -22,6 +22,15 @@ Public Class JobTests
         Assert.True(main.Tellavel.Visible)
         Assert.Equal({"About", "Quit"}, main.ContextMenuStrip1.Items.Cast(Of ToolStripItem).Select(Function(item) item.Text))
         Assert.Equal({"JPG_Capture", "capture NOW"}, {main.Text, main.Cap_Now_btn.Text})
+
+        ' The next start keeps the settings that config.ini holds.
+        File.WriteAllText(Path.Combine(Application.StartupPath, "config.ini"), "Prefix_fn = shot_")
+        main.CloseToolStripMenuItem.PerformClick()
+        Assert.True(WaitFor(Function() main.IsDisposed))
+        Started()
+        Assert.Equal({"shot_", "png"}, {Prefix_fn, Subfix_fn})
+        File.Delete(Path.Combine(Application.StartupPath, "config.ini"))
+        Prefix_fn = "tellavel_"
     End Sub
 
     <Fact>
@@ -163,6 +172,19 @@ Public Class JobTests
         Drag(grab, grab - New Size(60, 40))
         Assert.True(form.Panel2.AutoScrollPosition.X < scrolled.X)
         Assert.True(form.Panel2.AutoScrollPosition.Y < scrolled.Y)
+        form.Close()
+
+        ' Wide but short, and narrow but tall: each loads, and the tall one scrolls to its top.
+        Dim failure As Exception = Nothing
+        Dim failed As Threading.ThreadExceptionEventHandler = Sub(sender, e) failure = e.Exception
+        AddHandler Application.ThreadException, failed
+        form = Preview(New Size(1600, 100))
+        RemoveHandler Application.ThreadException, failed
+        Assert.Null(failure)
+        Assert.Equal(0, form.Panel2.AutoScrollPosition.Y)
+        form.Close()
+        form = Preview(New Size(100, 1200))
+        Assert.Equal(0, form.PictureBox1.Top - form.Panel2.AutoScrollPosition.Y)
     End Sub
 
     <Fact>
@@ -198,12 +220,12 @@ Public Class JobTests
     ''' runs the path that finds no bitmap.
     ''' </summary>
     <Fact>
-    Public Sub SaveScreen_WithoutABitmapOnTheClipboard_WritesNoFile_YetReturnsTrue()
+    Public Sub SaveScreen_WithoutABitmapOnTheClipboard_WritesNoFile_AndReturnsFalse()
         Dim main As Global.Tellavel.Main = Started()
         Dim file As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName() & ".png")
         Clipboard.SetText("no bitmap")
 
-        Assert.True(main.SaveScreen(file))
+        Assert.False(main.SaveScreen(file))
 
         Assert.False(System.IO.File.Exists(file))
         Assert.Null(Global.Tellavel.My.Forms.preview.PictureBox1.Image)

@@ -10,13 +10,14 @@ Public Class JobTests
 
     <Fact>
     Public Sub Start_FromAnotherWorkingFolder_WritesAndReadsConfigIni_RegistersTheHotkey_AndShowsTheTrayIcon()
+        Dim config As String = Path.Combine(Application.StartupPath, "config.ini")
         Startup_path = Nothing
         Environment.CurrentDirectory = Path.GetTempPath()
-        File.Delete(Path.Combine(Application.StartupPath, "config.ini"))
+        File.Delete(config)
 
         Dim main As Global.Tellavel.Main = Started()
 
-        Assert.Equal("Dir_Path = C:\temp\Tellavel\", File.ReadAllLines(Path.Combine(Application.StartupPath, "config.ini"))(0))
+        Assert.Equal("Dir_Path = C:\temp\Tellavel\", File.ReadAllLines(config)(0))
         Assert.Equal({"C:\temp\Tellavel\", "tellavel_", "png"}, {Dir_Path, Prefix_fn, Subfix_fn})
         Assert.Equal({2, Keys.G, 3}, {hotfsModifiers_reg, hotVkey_reg, Area})
         Assert.True(main.Tellavel.Visible)
@@ -24,12 +25,12 @@ Public Class JobTests
         Assert.Equal({"JPG_Capture", "capture NOW"}, {main.Text, main.Cap_Now_btn.Text})
 
         ' The next start keeps the settings that config.ini holds.
-        File.WriteAllText(Path.Combine(Application.StartupPath, "config.ini"), "Prefix_fn = shot_")
+        File.WriteAllText(config, "Prefix_fn = shot_")
         main.CloseToolStripMenuItem.PerformClick()
         Assert.True(WaitFor(Function() main.IsDisposed))
         Started()
         Assert.Equal({"shot_", "png"}, {Prefix_fn, Subfix_fn})
-        File.Delete(Path.Combine(Application.StartupPath, "config.ini"))
+        File.Delete(config)
         Prefix_fn = "tellavel_"
     End Sub
 

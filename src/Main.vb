@@ -199,10 +199,7 @@ ErrorHandler:
         inVisibleCapWin.PrepareCap(True)
     End Sub
 
-    ''' <summary>
-    ''' This item's text is "About", so it opens the about window rather than capturing.
-    ''' </summary>
-    Private Sub CaptureToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CaptureToolStripMenuItem.Click
+    Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
 
         about.Show()
 

@@ -77,7 +77,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub TrayMenuAbout_OpensTheAboutWindow()
-        Started().CaptureToolStripMenuItem.PerformClick()
+        Started().AboutToolStripMenuItem.PerformClick()
 
         Assert.True(WaitFor(Function() Global.Tellavel.My.Forms.about.Visible))
         Assert.Contains("(c) 2007", Global.Tellavel.My.Forms.about.Label1.Text)

@@ -7,7 +7,7 @@ Module IO
         Dir_Path = "C:\temp\Tellavel\"
         Prefix_fn = "tellavel_"
         Subfix_fn = "png"
-        hotfsModifiers = 2
+        hotfsModifiers = HotkeyModifierDefinition.Control
         hotVkey = Keys.G
         Area = 3
 

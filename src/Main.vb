@@ -176,8 +176,8 @@ ErrorHandler:
 
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        MsgBox("Written by Jane Doe." + Chr(13) + Chr(10) + _
-               "(c) 2007 Sample Software Co." + Chr(13) + Chr(10) + _
+        MsgBox("Written by Jane Doe." + vbCrLf + _
+               "(c) 2007 Sample Software Co." + vbCrLf + _
                "http://www.sample-software.example/")
     End Sub
 

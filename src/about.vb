@@ -9,8 +9,8 @@ Public Class about
     Public Sub New()
         Label1.AutoSize = True
         Label1.Location = New System.Drawing.Point(12, 12)
-        Label1.Text = "Written by Jane Doe." + Chr(13) + Chr(10) + _
-               "(c) 2007 Sample Software Co." + Chr(13) + Chr(10) + _
+        Label1.Text = "Written by Jane Doe." + vbCrLf + _
+               "(c) 2007 Sample Software Co." + vbCrLf + _
                "http://www.sample-software.example/"
         Me.Controls.Add(Label1)
         Me.ClientSize = New System.Drawing.Size(300, 80)

@@ -17,9 +17,7 @@ Module IO
     End Sub
 
     Public Sub get_Startup_path()
-        Dim aPath As String = Application.StartupPath
-        aPath = Standardize_path(aPath)
-        Startup_path = aPath
+        Startup_path = Standardize_path(Application.StartupPath)
     End Sub
 
     Public Sub get_Config(ByVal Config_fn As String)

@@ -19,10 +19,9 @@ Public Class inVisibleCapWin
     End Sub
     Private Sub inVisibleCapWin_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         start = True
-        Dim origin As Point = New Point
         ' Cursor.Position is in screen coordinates, not client ones, so drawRect is built in
         ' screen space.
-        origin = Cursor.Position
+        Dim origin As Point = Cursor.Position
         startX = origin.X
         startY = origin.Y
         Debug.Print("start: " & startX & "," & startY)
@@ -30,8 +29,7 @@ Public Class inVisibleCapWin
 
     Private Sub inVisibleCapWin_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If start = True Then
-            Dim current As Point = New Point
-            current = Cursor.Position
+            Dim current As Point = Cursor.Position
             Me.drawRect = general.makeRectangle(startX, startY, current.X, current.Y)
             ' The whole form is invalidated so the previous, larger rectangle is erased while
             ' dragging.

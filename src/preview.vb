@@ -100,7 +100,7 @@ Public Class preview
             Panel2.ScrollControlIntoView(PictureBox1)
         ElseIf PictureBox1.Width < Panel2.Width Then
             PictureBox1.Left = CInt((Panel2.ClientSize.Width - PictureBox1.Width) / 2)
-            PictureBox1.Top = CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2)
+            PictureBox1.Top = Math.Max(0, CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2))
             Panel2.ScrollControlIntoView(PictureBox1)
         End If
     End Sub
@@ -116,7 +116,7 @@ Public Class preview
             Panel2.ScrollControlIntoView(PictureBox1)
         ElseIf PictureBox1.Width < Panel2.Width Then
             PictureBox1.Left = CInt((Panel2.ClientSize.Width - PictureBox1.Width) / 2)
-            PictureBox1.Top = CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2)
+            PictureBox1.Top = Math.Max(0, CInt((Panel2.ClientSize.Height - PictureBox1.Height) / 2))
             Panel2.ScrollControlIntoView(PictureBox1)
         End If
     End Sub

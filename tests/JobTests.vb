@@ -175,7 +175,8 @@ Public Class JobTests
         Assert.True(form.Panel2.AutoScrollPosition.Y < scrolled.Y)
         form.Close()
 
-        ' Wide but short, and narrow but tall: each loads, and the tall one scrolls to its top.
+        ' Wide but short, and narrow but tall: each loads, and the tall one stays at its top when
+        ' the window is resized.
         Dim failure As Exception = Nothing
         Dim failed As Threading.ThreadExceptionEventHandler = Sub(sender, e) failure = e.Exception
         AddHandler Application.ThreadException, failed
@@ -185,6 +186,8 @@ Public Class JobTests
         Assert.Equal(0, form.Panel2.AutoScrollPosition.Y)
         form.Close()
         form = Preview(New Size(100, 1200))
+        Assert.Equal(0, form.PictureBox1.Top - form.Panel2.AutoScrollPosition.Y)
+        form.Width += 20
         Assert.Equal(0, form.PictureBox1.Top - form.Panel2.AutoScrollPosition.Y)
     End Sub
 
